@@ -152,15 +152,15 @@ Public Class frmMain
                             ' Each branch writes the sc.exe command into Label1 before running it,
                             ' because executeCommand always runs whatever Label1 holds. The copy
                             ' and the registry entry are done before sc.exe create runs.
-                            Label1.Text = "sc.exe create " & Chr(34) & Label6.Text & Chr(34) & " binPath= " & Chr(34) & installPath & Label6.Text & ".exe" & Chr(34) & " type= own type= interact start= auto" & Chr(34)
+                            Label1.Text = "sc.exe create " & Chr(34) & Label6.Text & Chr(34) & " binPath= " & Chr(34) & installPath & Label6.Text & ".exe" & Chr(34) & " type= own type= interact start= auto"
                             executeCommand()
                             Timer1.Enabled = True
                         ElseIf CheckBox1.Checked = True And CheckBox3.Checked = False Then
-                            Label1.Text = "sc.exe create " & Chr(34) & Label6.Text & Chr(34) & " binPath= " & Chr(34) & installPath & Label6.Text & ".exe" & Chr(34) & " start= auto" & Chr(34)
+                            Label1.Text = "sc.exe create " & Chr(34) & Label6.Text & Chr(34) & " binPath= " & Chr(34) & installPath & Label6.Text & ".exe" & Chr(34) & " start= auto"
                             executeCommand()
                             Timer1.Enabled = True
                         ElseIf CheckBox1.Checked = False And CheckBox3.Checked = True Then
-                            Label1.Text = "sc.exe create " & Chr(34) & Label6.Text & Chr(34) & " binPath= " & Chr(34) & installPath & Label6.Text & ".exe" & Chr(34) & " type= own type= interact" & Chr(34)
+                            Label1.Text = "sc.exe create " & Chr(34) & Label6.Text & Chr(34) & " binPath= " & Chr(34) & installPath & Label6.Text & ".exe" & Chr(34) & " type= own type= interact"
                             executeCommand()
                             Timer1.Enabled = True
                         End If
@@ -260,6 +260,8 @@ Public Class frmMain
         If NextRegKey = 0 Then
             NextRegKey = 1
         End If
+        ' Mono's read-only DataGrid shows rows added after binding only once the list is refreshed.
+        CType(BindingContext(DataTable1), CurrencyManager).Refresh()
     End Sub
 
 #End Region
