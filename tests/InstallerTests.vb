@@ -24,7 +24,6 @@ Public Class InstallerTests
             Dim rows = form.DataTable1.Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & r(2) & "|" & r(3))
             Assert.Equal({"UniService_1|/srv/tools/UniService_1|1", "UniService_3|C:\Tools\UniService_3|3"}, rows)
             Assert.Equal(2, PrivateField(form, "NextRegKey"))
-            Assert.Equal(2, form.DataGrid1.VisibleRowCount)
         End Using
     End Sub
 

@@ -260,7 +260,7 @@ Public Class frmMain
         If NextRegKey = 0 Then
             NextRegKey = 1
         End If
-        ' Mono's read-only DataGrid shows rows added after binding only once the list is refreshed.
+        ' On Mono the grid shows the rows added here only once its list is refreshed.
         CType(BindingContext(DataTable1), CurrencyManager).Refresh()
     End Sub
 
