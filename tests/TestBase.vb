@@ -9,11 +9,12 @@ Public MustInherit Class TestBase
     Implements IDisposable
 
     Protected Shared ReadOnly Bin As String = AppDomain.CurrentDomain.BaseDirectory
-    Protected Shared ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "uniservice-tests-" & Process.GetCurrentProcess.Id)
+    Protected Shared ReadOnly Work As String = Path.Combine(Bin, "work")
     Protected Shared ReadOnly EventLogDir As String = Path.Combine(Work, "eventlog")
     Protected Const Section As String = "Installed Services"
 
     Shared Sub New()
+        If Directory.Exists(Work) Then Directory.Delete(Work, True)
         Directory.CreateDirectory(Work)
         Environment.SetEnvironmentVariable("HOME", Work)
         Environment.SetEnvironmentVariable("PATH", Bin & ":" & Environment.GetEnvironmentVariable("PATH"))
