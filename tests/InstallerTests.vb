@@ -48,6 +48,7 @@ Public Class InstallerTests
     Public Sub CreateServiceCopiesTheHostWritesTheIniSavesTheEntryAndCreatesTheService(ByVal autoStart As Boolean, ByVal interact As Boolean, ByVal type As String, ByVal start As String)
         Dim folder As String = AppFolder("create" & autoStart & interact)
         Dim record As String = Path.Combine(Work, ".sc-services", "UniService_1")
+        Dim recorded = Function(name As String) If(File.Exists(Path.Combine(record, name)), File.ReadAllText(Path.Combine(record, name)), Nothing)
         Using form As frmMain = Installer()
             Browse(form, Path.Combine(folder, "app.exe"))
             form.CheckBox1.Checked = autoStart
@@ -58,9 +59,9 @@ Public Class InstallerTests
             Assert.Equal(Path.Combine(folder, "app.exe") & ":,:5", New Global.UniService.UniService().normalantx(ini(0)))
             Assert.StartsWith("This file was auto-created", ini(2))
             Assert.Equal(Path.Combine(folder, "UniService_1"), GetSetting("VELDAZO Service Installer", Section, "1"))
-            Assert.Equal(Path.Combine(folder, "UniService_1.exe"), File.ReadAllText(Path.Combine(record, "binpath")))
-            Assert.Equal(type, If(File.Exists(Path.Combine(record, "type")), File.ReadAllText(Path.Combine(record, "type")), Nothing))
-            Assert.Equal(start, If(File.Exists(Path.Combine(record, "start")), File.ReadAllText(Path.Combine(record, "start")), Nothing))
+            Assert.Equal(Path.Combine(folder, "UniService_1.exe"), recorded("binpath"))
+            Assert.Equal(type, recorded("type"))
+            Assert.Equal(start, recorded("start"))
             Assert.True(form.Timer1.Enabled)
         End Using
         Directory.Delete(record, True)
@@ -92,7 +93,7 @@ Public Class InstallerTests
         End Using
         ' What the create timer goes on to do: start the service, whose demo box is answered.
         Shell("sc.exe start UniService_1", AppWinStyle.Hide, True)
-        Process.Start("timeout", "20 xdotool search --sync --name ""^DEMO VERSION$"" windowfocus key Return").WaitForExit()
+        AnswerServiceDemoBox()
         Assert.True(Eventually(Function() Running("app")))
         Using form As frmMain = Installer()
             Dim texts As List(Of String) = Answered(

@@ -51,7 +51,7 @@ Public Class ServiceTests
         File.Copy(Path.Combine(Bin, "UniService.exe"), Path.Combine(folder, "UniService_1.exe"))
         File.WriteAllText(Path.Combine(folder, "wsTM.ini"), Encoded(Path.Combine(folder, "app.exe") & ":,:1") & vbCrLf)
         Dim host As Process = Process.Start("mono-service", "--no-daemon -l:" & folder & "/lock -d:" & folder & " " & folder & "/UniService_1.exe")
-        Process.Start("timeout", "20 xdotool search --sync --name ""^DEMO VERSION$"" windowfocus key Return").WaitForExit()
+        AnswerServiceDemoBox()
         Assert.True(Eventually(Function() Running("app")))
         Process.GetProcessesByName("app")(0).Kill()
         Assert.True(host.WaitForExit(10000))

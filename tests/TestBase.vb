@@ -19,6 +19,7 @@ Public MustInherit Class TestBase
         Environment.SetEnvironmentVariable("HOME", Work)
         Environment.SetEnvironmentVariable("PATH", Bin & ":" & Environment.GetEnvironmentVariable("PATH"))
         Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", "local:" & EventLogDir)
+        File.WriteAllText(Path.Combine(Work, "app.c"), "#include <unistd.h>" & vbLf & "int main(void){for(;;)pause();}" & vbLf)
         ' The test host's base folder has no trailing separator, so the installer's
         ' App_Path() & "UniService.exe" names a file beside that folder: the host stands there too.
         File.Copy(Path.Combine(Bin, "UniService.exe"), Bin & "UniService.exe", True)
@@ -33,7 +34,6 @@ Public MustInherit Class TestBase
     Protected Shared Function AppFolder(ByVal name As String) As String
         Dim folder As String = Path.Combine(Work, name)
         Directory.CreateDirectory(folder)
-        File.WriteAllText(Path.Combine(Work, "app.c"), "#include <unistd.h>" & vbLf & "int main(void){for(;;)pause();}" & vbLf)
         Process.Start("gcc", "-o """ & Path.Combine(folder, "app.exe") & """ """ & Path.Combine(Work, "app.c") & """").WaitForExit()
         Return folder
     End Function
@@ -92,6 +92,11 @@ Public MustInherit Class TestBase
         Return texts
     End Function
 
+    ''' <summary>Answers the demo box of a service running in a process of its own.</summary>
+    Protected Shared Sub AnswerServiceDemoBox()
+        Process.Start("timeout", "20 xdotool search --sync --name ""^DEMO VERSION$"" windowfocus key Return").WaitForExit()
+    End Sub
+
     Protected Shared Function PrivateField(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
     End Function
@@ -100,7 +105,7 @@ Public MustInherit Class TestBase
         target.GetType.GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Sub
 
-    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+    Public Sub Dispose() Implements IDisposable.Dispose
         Try
             DeleteSetting("VELDAZO Service Installer", Section)
         Catch ex As ArgumentException
