@@ -45,6 +45,7 @@ Public Class InstallerTests
     <InlineData(True, True, "interact", "auto")>
     <InlineData(True, False, Nothing, "auto")>
     <InlineData(False, True, "interact", Nothing)>
+    <InlineData(False, False, Nothing, Nothing)>
     Public Sub CreateServiceCopiesTheHostWritesTheIniSavesTheEntryAndCreatesTheService(ByVal autoStart As Boolean, ByVal interact As Boolean, ByVal type As String, ByVal start As String)
         Dim folder As String = AppFolder("create" & autoStart & interact)
         Dim record As String = Path.Combine(Work, ".sc-services", "UniService_1")

@@ -29,8 +29,11 @@ Public Class ServiceTests
         Return service
     End Function
 
-    <Fact> Public Sub StartLaunchesTheProgramNamedInTheIniAndLogs()
-        Dim service As Hosted = Started(Encoded(Path.Combine(AppFolder("start"), "app.exe") & ":,:5"))
+    <Theory>
+    <InlineData("")>
+    <InlineData(" /x")>
+    Public Sub StartLaunchesTheProgramNamedInTheIniAndLogs(ByVal arguments As String)
+        Dim service As Hosted = Started(Encoded(Path.Combine(AppFolder("start"), "app.exe") & arguments & ":,:5"))
         Try
             Assert.True(Running("app"))
             Assert.Contains("UniService start the app", EventLogText())
@@ -67,6 +70,10 @@ Public Class ServiceTests
         Started(line).Halt()
         Assert.False(Running("app"))
         Assert.Equal(String.Empty, EventLogText())
+    End Sub
+
+    <Fact> Public Sub StartFailsForALineWithoutTheInterval()
+        Assert.Throws(Of IndexOutOfRangeException)(Sub() Started(Encoded("/opt/app.exe")))
     End Sub
 
     <Fact> Public Sub TheEncodingsRandomDigitsDoNotMatterToTheDecoding()

@@ -14,6 +14,7 @@ Public Class frmMain
 
     Dim installPath As String = String.Empty
     Dim NextRegKey As Integer = 0
+    Dim RowToStop As Integer = -1
 
     Shared Sub Main()
         Application.Run(New frmMain)
@@ -30,6 +31,7 @@ Public Class frmMain
              MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 Label1.Text = "sc.exe stop " & Chr(34) & SfnToStop & Chr(34)
                 executeCommand()
+                RowToStop = DataGrid1.CurrentRowIndex
                 StopServiceDelay.Enabled = True
             End If
         End If
@@ -163,6 +165,10 @@ Public Class frmMain
                             Label1.Text = "sc.exe create " & Chr(34) & Label6.Text & Chr(34) & " binPath= " & Chr(34) & installPath & Label6.Text & ".exe" & Chr(34) & " type= own type= interact"
                             executeCommand()
                             Timer1.Enabled = True
+                        Else
+                            Label1.Text = "sc.exe create " & Chr(34) & Label6.Text & Chr(34) & " binPath= " & Chr(34) & installPath & Label6.Text & ".exe" & Chr(34)
+                            executeCommand()
+                            Timer1.Enabled = True
                         End If
                     End If
                 Else
@@ -269,7 +275,7 @@ Public Class frmMain
 #Region "TextBox Description GotFocus"
 
     Private Sub TextBox1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus
-        TextBox1.Text = String.Empty
+        If TextBox1.Text = "Please enter description of this service." Then TextBox1.Text = String.Empty
     End Sub
 
 #End Region
@@ -367,16 +373,15 @@ Public Class frmMain
             ProgressBar1.Value += 1
         Else
             StopServiceDelay.Enabled = False
-            ' The row is read again when the timer finishes, so the deletion acts on whatever row
-            ' is selected at that moment.
-            If DataTable1.Rows.Count > 0 AndAlso DataGrid1.CurrentRowIndex > -1 Then
-                SfnToStop = CType(DataTable1.Rows(DataGrid1.CurrentRowIndex).Item(0), String)
+            ' The deletion acts on the row that was stopped, whatever row is selected now.
+            If DataTable1.Rows.Count > 0 AndAlso RowToStop > -1 Then
+                SfnToStop = CType(DataTable1.Rows(RowToStop).Item(0), String)
                 Label1.Text = "sc.exe delete " & Chr(34) & SfnToStop & Chr(34)
                 executeCommand()
                 ' Column 2 holds installPath plus the service name without ".exe". Column 3 holds
                 ' the registry key number that SaveSetting used.
-                DelFiles(CType(DataTable1.Rows(DataGrid1.CurrentRowIndex).Item(2), String))
-                DeleteSetting("VELDAZO Service Installer", "Installed Services", CType(DataTable1.Rows(DataGrid1.CurrentRowIndex).Item(3), String))
+                DelFiles(CType(DataTable1.Rows(RowToStop).Item(2), String))
+                DeleteSetting("VELDAZO Service Installer", "Installed Services", CType(DataTable1.Rows(RowToStop).Item(3), String))
                 LoadInstalledServices()
                 MessageBox.Show("Service successfully Uninstalled.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ProgressBar1.Value = 0

@@ -97,10 +97,10 @@ Public Class UniService
         ' An interval under one second leaves the program unstarted.
         If vreme >= 1000 Then
           Shell(putanja, 1)
-          ' App becomes the bare file name without ".exe" or quotes. That is the form matched
-          ' against Process.ProcessName and used as the event log source.
-          App = Replace(putanja, ".exe", "")
-          App = Replace(App, Chr(34), "")
+          ' App becomes the bare file name without quotes, ".exe" or the arguments after it. That
+          ' is the form matched against Process.ProcessName and used as the event log source.
+          App = Replace(putanja, Chr(34), "")
+          App = Strings.Left(App, InStr(App & ".exe", ".exe") - 1)
           Dim App_pom As String = String.Empty
           ' Characters are collected from the end back to the last slash. With no slash, App keeps
           ' the whole string.
@@ -128,16 +128,18 @@ Public Class UniService
         End If
       End If
     Catch ex As Exception
+      ' Thrown on, the failure is logged and the service does not start.
+      Throw
     End Try
   End Sub
 
   Protected Overrides Sub OnStop()
-    zaustaviProgram()
     ' t stays Nothing when OnStart did not start the program.
     If t IsNot Nothing Then
       t.Stop()
       t.Dispose()
     End If
+    zaustaviProgram()
   End Sub
   Private Sub zaustaviProgram()
     Try
