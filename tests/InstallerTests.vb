@@ -57,7 +57,7 @@ Public Class InstallerTests
             Assert.Empty(Answered(AddressOf form.Button1.PerformClick))
             Assert.Equal(File.ReadAllBytes(Path.Combine(Bin, "UniService.exe")), File.ReadAllBytes(Path.Combine(folder, "UniService_1.exe")))
             Dim ini() As String = File.ReadAllLines(Path.Combine(folder, "wsTM.ini"))
-            Assert.Equal(Path.Combine(folder, "app.exe") & ":,:5", New Global.UniService.UniService().normalantx(ini(0)))
+            Assert.Equal(Path.Combine(folder, "app.exe") & ":,:5", New Global.UniService.UniService().decryptedString(ini(0)))
             Assert.StartsWith("This file was auto-created", ini(2))
             Assert.Equal(Path.Combine(folder, "UniService_1"), GetSetting("VELDAZO Service Installer", Section, "1"))
             Assert.Equal(Path.Combine(folder, "UniService_1.exe"), recorded("binpath"))

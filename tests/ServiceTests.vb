@@ -80,8 +80,8 @@ Public Class ServiceTests
         Dim first As String = Encoded("/opt/app.exe:,:7")
         Dim second As String = Encoded("/opt/app.exe:,:7")
         Assert.NotEqual(first, second)
-        Assert.Equal("/opt/app.exe:,:7", New Global.UniService.UniService().normalantx(first))
-        Assert.Equal("/opt/app.exe:,:7", New Global.UniService.UniService().normalantx(second))
+        Assert.Equal("/opt/app.exe:,:7", New Global.UniService.UniService().decryptedString(first))
+        Assert.Equal("/opt/app.exe:,:7", New Global.UniService.UniService().decryptedString(second))
     End Sub
 
 End Class

@@ -55,19 +55,19 @@ Public Class UniService
   ''' the character code, e.g. "x195xxx" gives 195 / 3 = 65, which is "A". If any block fails to
   ''' convert, the whole result is empty.
   ''' </summary>
-  Function normalantx(ByVal kodirano As String) As String
-    Dim normalant As String = String.Empty
+  Function decryptedString(ByVal kodirano As String) As String
+    Dim sDECRYPT As String = String.Empty
     Dim i As Integer
     Dim deo As String
     Try
       For i = 1 To Len(kodirano) Step 7
         deo = Mid(kodirano, i + 1, 3)
-        normalant = normalant & Chr(CInt(CInt(deo) / 3))
+        sDECRYPT = sDECRYPT & Chr(CInt(CInt(deo) / 3))
       Next
     Catch ex As Exception
-      normalant = String.Empty
+      sDECRYPT = String.Empty
     End Try
-    Return normalant
+    Return sDECRYPT
   End Function
   Function App_Path() As String
     Return System.AppDomain.CurrentDomain.BaseDirectory
@@ -86,7 +86,7 @@ Public Class UniService
       Dim sr As New StreamReader(App_path_ & "\wsTM.ini")
       loz = sr.ReadLine()
       sr.Close()
-      konfiguracija = normalantx(loz)
+      konfiguracija = decryptedString(loz)
       ' An empty or undecodable first line starts nothing and sets no timer.
       If konfiguracija <> String.Empty Then
         ' Decoded text is the command line, then ":,:", then the check interval in seconds; e.g.

@@ -114,7 +114,7 @@ Public Class frmMain
 #Region "copy exe file and create ini"
     Public Function FileKopija() As Boolean
         Dim Linija As String
-        Dim tre As String = "This file was auto-created by Service Installer." & vbCrLf & _
+        Dim notice As String = "This file was auto-created by Service Installer." & vbCrLf & _
             "Please do not modify or delete this file. That may causes unexpected behaviors and crashes the service." _
             & vbCrLf & _
             "Please follow the procedure if you want to remove this service." & vbCrLf & _
@@ -127,7 +127,7 @@ Public Class frmMain
             ' 10 seconds, separated by ":,:".
             Linija = Label5.Text & ":,:" & CStr(TrackBar1.Value)
             FileOpen(1, installPath & "wsTM.ini", OpenMode.Output, OpenAccess.Default, OpenShare.Default)
-            Print(1, encryptedString(Linija) & vbCrLf & vbCrLf & tre)
+            Print(1, encryptedString(Linija) & vbCrLf & vbCrLf & notice)
             FileClose(1)
             FileKopija = True
         Catch ex As Exception
@@ -187,15 +187,15 @@ Public Class frmMain
 #Region "Timer tick event"
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim sfn As String
+        Dim description As String
         If ProgressBar1.Value < ProgressBar1.Maximum Then
             ProgressBar1.Value += 1
         Else
             Timer1.Enabled = False
             ' The description is wrapped in double quotes on the sc.exe command line, so quotes
             ' inside it are turned into apostrophes.
-            sfn = TextBox1.Text.Replace(ControlChars.Quote, "'"c) & vbCrLf & "Service created using VELDAZO UniService Installer."
-            Label1.Text = "sc.exe description " & Chr(34) & Label6.Text & Chr(34) & " " & Chr(34) & sfn & Chr(34)
+            description = TextBox1.Text.Replace(ControlChars.Quote, "'"c) & vbCrLf & "Service created using VELDAZO UniService Installer."
+            Label1.Text = "sc.exe description " & Chr(34) & Label6.Text & Chr(34) & " " & Chr(34) & description & Chr(34)
             executeCommand()
             If CheckBox2.Checked = True Then
                 Label1.Text = "sc.exe start " & Chr(34) & Label6.Text & Chr(34)
@@ -211,7 +211,7 @@ Public Class frmMain
 
 #Region "Form load"
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim ProductVersion As String
         ProductVersion = System.Windows.Forms.Application.ProductVersion
         Me.Text = Me.Text & " " & ProductVersion & "  DEMO VERSION"
@@ -237,8 +237,8 @@ Public Class frmMain
     End Sub
 
     Private Sub LoadInstalledServices()
-        Dim TrageValue As String = String.Empty
-        Dim TrageZnak As String = String.Empty
+        Dim savedPath As String = String.Empty
+        Dim serviceName As String = String.Empty
         Dim keyIndex As Integer
         Dim charPos As Integer
         NextRegKey = 0
@@ -246,17 +246,17 @@ Public Class frmMain
         ' Only keys 1 to 100 are read. NextRegKey becomes the first empty key, or 1 if all of them
         ' are taken.
         For keyIndex = 1 To 100
-            TrageValue = GetSetting("VELDAZO Service Installer", "Installed Services", CStr(keyIndex))
-            If TrageValue <> String.Empty Then
-                For charPos = Len(TrageValue) To 1 Step -1
-                    If Mid(TrageValue, charPos, 1) = "\" Or Mid(TrageValue, charPos, 1) = "/" Then
+            savedPath = GetSetting("VELDAZO Service Installer", "Installed Services", CStr(keyIndex))
+            If savedPath <> String.Empty Then
+                For charPos = Len(savedPath) To 1 Step -1
+                    If Mid(savedPath, charPos, 1) = "\" Or Mid(savedPath, charPos, 1) = "/" Then
                         ' The name shown is the text after the last slash, e.g.
                         ' "C:\Tools\UniService_1" gives "UniService_1".
-                        TrageZnak = Strings.Right(TrageValue, Len(TrageValue) - charPos)
+                        serviceName = Strings.Right(savedPath, Len(savedPath) - charPos)
                         Exit For
                     End If
                 Next charPos
-                CreateNewDataRow(TrageZnak, "Test", TrageValue, keyIndex)
+                CreateNewDataRow(serviceName, "Test", savedPath, keyIndex)
             Else
                 If NextRegKey = 0 Then
                     NextRegKey = keyIndex
@@ -320,17 +320,17 @@ Public Class frmMain
 
 #Region "Normal string encrypt function"
 
-    Function normalantx(ByVal kodirano As String) As String
+    Function decryptedString(ByVal kodirano As String) As String
         Dim sDECRYPT As String = String.Empty
         Dim i As Integer
-        Dim ort As String
+        Dim deo As String
         Try
             ' Reverses encryptedString. Each character is a 7-digit group whose digits 2 to 4 hold
             ' its code times 3, so "x195yyy" gives Chr(65) = "A". Any group that fails to parse
             ' makes the whole result empty.
             For i = 1 To Len(kodirano) Step 7
-                ort = Mid(kodirano, i + 1, 3)
-                sDECRYPT = sDECRYPT & (Chr((CInt(ort) / 3)))
+                deo = Mid(kodirano, i + 1, 3)
+                sDECRYPT = sDECRYPT & (Chr((CInt(deo) / 3)))
             Next i
         Catch ex As Exception
             sDECRYPT = String.Empty
@@ -342,24 +342,24 @@ Public Class frmMain
         Dim originalString As String
         Dim i, lngth As Integer
         Dim charPos As Integer
-        Dim ctr As String
+        Dim filler As String
         encryptedString = String.Empty
         On Error Resume Next
         For charPos = 1 To Len(strIn)
             originalString = Mid(strIn, charPos, 1)
-            ctr = Replace(Strings.Right(CStr(Rnd(1)), 3), ".", "8", 1, -1, CompareMethod.Binary)
-            lngth = Len(ctr)
+            filler = Replace(Strings.Right(CStr(Rnd(1)), 3), ".", "8", 1, -1, CompareMethod.Binary)
+            lngth = Len(filler)
             If lngth < 3 Then
                 For i = lngth To 3
-                    ctr = ctr & "0"
+                    filler = filler & "0"
                 Next i
             ElseIf lngth > 3 Then
-                ctr = Mid(ctr, 1, 3)
+                filler = Mid(filler, 1, 3)
             End If
             ' One random digit, then the character code times 3 padded to three digits, then the
-            ' filler digits from ctr. For example, "A" (65) becomes "?195???". normalantx depends
+            ' filler digits. For example, "A" (65) becomes "?195???". decryptedString depends
             ' on this layout.
-            encryptedString = encryptedString & Strings.Right(CStr(Rnd(1)), 1) & Format(Asc(originalString) * 3, "000") & ctr
+            encryptedString = encryptedString & Strings.Right(CStr(Rnd(1)), 1) & Format(Asc(originalString) * 3, "000") & filler
         Next charPos
     End Function
 
