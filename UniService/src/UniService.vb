@@ -62,7 +62,7 @@ Public Class UniService
     Try
       For i = 1 To Len(kodirano) Step 7
         deo = Mid(kodirano, i + 1, 3)
-        sDECRYPT = sDECRYPT & Chr(CInt(CInt(deo) / 3))
+        sDECRYPT = sDECRYPT & Chr(CInt(deo) / 3)
       Next
     Catch ex As Exception
       sDECRYPT = String.Empty
@@ -79,11 +79,10 @@ Public Class UniService
       "Go to the Web page http://www.vendor.example/UniService.html to see the details.", _
       vbQuestion, "DEMO VERSION")
 
-      Dim App_path_ As String = App_Path()
       Dim loz As String = String.Empty
       Dim putanja As String = String.Empty
       Dim konfiguracija As String
-      Dim sr As New StreamReader(App_path_ & "\wsTM.ini")
+      Dim sr As New StreamReader(App_Path() & "\wsTM.ini")
       loz = sr.ReadLine()
       sr.Close()
       konfiguracija = decryptedString(loz)
@@ -96,7 +95,7 @@ Public Class UniService
         Dim vreme As Integer = CInt(cfg(1)) * 1000
         ' An interval under one second leaves the program unstarted.
         If vreme >= 1000 Then
-          Shell(putanja, 1)
+          Shell(putanja, AppWinStyle.NormalFocus)
           ' App becomes the bare file name without quotes, ".exe" or the arguments after it. That
           ' is the form matched against Process.ProcessName and used as the event log source.
           App = Replace(putanja, Chr(34), "")
@@ -145,16 +144,12 @@ Public Class UniService
     Try
       Dim pArr() As Process
       Dim p As Process
-      Dim k As Integer
-      Dim myprocess As String
       pArr = Process.GetProcesses()
-      k = 0
       For Each p In pArr
-        myprocess = pArr(k).ProcessName.ToString
         ' Only the first process whose name matches App is ended.
-        If myprocess = App Then
-          pArr(k).Kill()
-          pArr(k).Dispose()
+        If p.ProcessName = App Then
+          p.Kill()
+          p.Dispose()
           Dim Log As New System.Diagnostics.EventLog
           If Not System.Diagnostics.EventLog.SourceExists(App) Then
             System.Diagnostics.EventLog.CreateEventSource(App, "Application")
@@ -163,7 +158,6 @@ Public Class UniService
           Log.WriteEntry("UniService and " & App & " was stopped.")
           Exit Sub
         End If
-        k = k + 1
       Next
     Catch ex As Exception
     End Try
@@ -172,17 +166,12 @@ Public Class UniService
     Try
       Dim pArr() As Process
       Dim p As Process
-      Dim k As Integer
-      Dim myprocess As String
       pArr = Process.GetProcesses()
-      k = 0
       For Each p In pArr
-        myprocess = pArr(k).ProcessName.ToString
         ' Any running process with this name counts as the started program.
-        If myprocess = App Then
+        If p.ProcessName = App Then
           Exit Sub
         End If
-        k = k + 1
       Next
       Dim Log As New System.Diagnostics.EventLog
       If Not System.Diagnostics.EventLog.SourceExists(App) Then

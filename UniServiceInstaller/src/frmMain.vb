@@ -79,7 +79,7 @@ Public Class frmMain
             FileExist = True
             ' File number 1 is shared with iniExist and FileKopija. Opening for input throws if
             ' the file is missing, and that is what turns the result False.
-            FileOpen(1, installPath & Label6.Text & ".exe", OpenMode.Input, OpenAccess.Default, OpenShare.Default)
+            FileOpen(1, installPath & Label6.Text & ".exe", OpenMode.Input)
             FileClose(1)
         Catch ex As Exception
             FileExist = False
@@ -93,7 +93,7 @@ Public Class frmMain
 
         Try
             iniExist = True
-            FileOpen(1, installPath & "wsTM.ini", OpenMode.Input, OpenAccess.Default, OpenShare.Default)
+            FileOpen(1, installPath & "wsTM.ini", OpenMode.Input)
             FileClose(1)
         Catch ex As Exception
             iniExist = False
@@ -126,7 +126,7 @@ Public Class frmMain
             ' The line stored in the ini holds the chosen exe path and the track bar value, 1 to
             ' 10 seconds, separated by ":,:".
             Linija = Label5.Text & ":,:" & CStr(TrackBar1.Value)
-            FileOpen(1, installPath & "wsTM.ini", OpenMode.Output, OpenAccess.Default, OpenShare.Default)
+            FileOpen(1, installPath & "wsTM.ini", OpenMode.Output)
             Print(1, encryptedString(Linija) & vbCrLf & vbCrLf & notice)
             FileClose(1)
             FileKopija = True
@@ -212,9 +212,7 @@ Public Class frmMain
 #Region "Form load"
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim ProductVersion As String
-        ProductVersion = System.Windows.Forms.Application.ProductVersion
-        Me.Text = Me.Text & " " & ProductVersion & "  DEMO VERSION"
+        Me.Text = Me.Text & " " & System.Windows.Forms.Application.ProductVersion & "  DEMO VERSION"
 
         LoadInstalledServices()
     End Sub
@@ -330,7 +328,7 @@ Public Class frmMain
             ' makes the whole result empty.
             For i = 1 To Len(kodirano) Step 7
                 deo = Mid(kodirano, i + 1, 3)
-                sDECRYPT = sDECRYPT & (Chr((CInt(deo) / 3)))
+                sDECRYPT = sDECRYPT & Chr(CInt(deo) / 3)
             Next i
         Catch ex As Exception
             sDECRYPT = String.Empty
@@ -347,7 +345,7 @@ Public Class frmMain
         On Error Resume Next
         For charPos = 1 To Len(strIn)
             originalString = Mid(strIn, charPos, 1)
-            filler = Replace(Strings.Right(CStr(Rnd(1)), 3), ".", "8", 1, -1, CompareMethod.Binary)
+            filler = Replace(Strings.Right(CStr(Rnd(1)), 3), ".", "8")
             lngth = Len(filler)
             If lngth < 3 Then
                 For i = lngth To 3
@@ -399,16 +397,12 @@ Public Class frmMain
                 Case 0
                     End
                 Case 1
-                    Dim strAppToRun As String
-                    strAppToRun = "UniService Installer.doc"
-                    Process.Start(strAppToRun)
+                    Process.Start("UniService Installer.doc")
                 Case 2
                     MessageBox.Show("Updates are disabled in the demo version.", Me.Text, MessageBoxButtons.OK, _
                     MessageBoxIcon.Information)
                 Case 3
-                    Dim strAppToRun As String
-                    strAppToRun = "http://www.vendor.example/UniService.html"
-                    Process.Start(strAppToRun)
+                    Process.Start("http://www.vendor.example/UniService.html")
             End Select
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
